@@ -1,4 +1,4 @@
-Module Common_Ops
+Public Module Common_Ops
     ''' <summary>
     ''' Returns the parent folder with a trailing backslash. Any exception yields "C:\".
     ''' </summary>

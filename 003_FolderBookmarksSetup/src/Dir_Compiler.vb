@@ -21,7 +21,7 @@ Public Class Dir_Compiler
             Dim Name As String = "DAT" & My.Computer.FileSystem.GetName(File) & ">"
             ReturnDC.AddData(AddMetaData(Name, Data))
         Next
-        For Each Dir In My.Computer.FileSystem.GetDirectories(Loc, FileIO.SearchOption.SearchTopLevelOnly, New String() {})
+        For Each Dir As String In My.Computer.FileSystem.GetDirectories(Loc, FileIO.SearchOption.SearchTopLevelOnly, New String() {})
             ' The trailing backslash is needed because nested paths are built by appending names
             ' directly.
             Dim DirData() As Byte = CompileDirData(Dir & "\")

@@ -224,7 +224,7 @@ skip:
     Public Sub ClearExist()
         If Not Directory.Exists(ArcDir) Then Exit Sub
         For Each File In My.Computer.FileSystem.GetFiles(ArcDir, FileIO.SearchOption.SearchAllSubDirectories)
-            If Not FB_Win.ExistCheck(FB_Win.ReadText(File)) Then
+            If Not FB_Win.ExistCheck(ReadText(File)) Then
                 My.Computer.FileSystem.DeleteFile(File)
             End If
         Next
@@ -320,7 +320,7 @@ skip:
     Private Sub Restore_BW_RunWorkerCompleted(ByVal sender As System.Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles Restore_BW.RunWorkerCompleted
         If Complete Then
             FB_Win.NotifyMsg("Bookmarks successfully restored!")
-            FB_Win.LoadCat()
+            FB_Win.LoadCats(-2)
             Close()
         Else
             FB_Win.NotifyMsg("Restore Bookmarks Failed.")

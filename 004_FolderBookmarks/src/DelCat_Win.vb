@@ -35,7 +35,7 @@ Public Class DelCat_Win
                         ' non-empty folder cannot be deleted.
                         My.Computer.FileSystem.DeleteDirectory(Categories & ComboBox1.Text, FileIO.DeleteDirectoryOption.DeleteAllContents)
                         FB_Win.NotifyMsg("'" & ComboBox1.Text & "' category deleted")
-                        FB_Win.LoadCat()
+                        FB_Win.LoadCats(-2)
                         FB_Win.RichTextBox1.Text = ""
                         Me.Close()
                     End If

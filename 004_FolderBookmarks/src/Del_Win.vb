@@ -33,7 +33,7 @@ Public Class Del_Win
                     ' Bookmarks are the .txt files directly inside the category folder; subfolders
                     ' are not searched.
                     For Each bmark In My.Computer.FileSystem.GetFiles(Categories & ComboBox1.Text, FileIO.SearchOption.SearchTopLevelOnly, "*.txt*")
-                        ListBox1.Items.Add(FB_Win.ExtractName(My.Computer.FileSystem.GetName(bmark), ".txt"))
+                        ListBox1.Items.Add(GetFileName(My.Computer.FileSystem.GetName(bmark), ".txt"))
                     Next
                     ListBox1.Sorted = True
                     ' The old selection is cleared with the list, so Delete must be disabled
@@ -60,7 +60,7 @@ Public Class Del_Win
                     My.Computer.FileSystem.DeleteFile(Categories & ComboBox1.Text & "\" & ListBox1.SelectedItem & ".txt")
                     FB_Win.NotifyMsg("'" & ListBox1.SelectedItem & "' bookmark deleted")
                     ' Refresh the main window so it no longer shows the deleted bookmark.
-                    FB_Win.LoadCat()  'Update Cat ListBox
+                    FB_Win.LoadCats(-2)  'Update Cat ListBox
                     Me.Close()
                 End If
             End If
