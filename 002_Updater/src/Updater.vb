@@ -144,6 +144,9 @@ Public Class Updater
                     UI.Close()
                     RaiseEvent Finish()
                 End If
+            Else
+                ' The check failed and OnError has reported it.
+                UI.Close()
             End If
 
         Catch ex As Exception
@@ -162,7 +165,8 @@ Public Class Updater
             End If
 
             My.Computer.Network.DownloadFile(DataURL, DownloadDir & Prog_Name & " Setup.exe")
-            Process.Start(DownloadDir & Prog_Name & " Setup.exe", "UPDT")
+            ' The setup finds its own folder only through the platform's separators under Mono.
+            Process.Start((DownloadDir & Prog_Name & " Setup.exe").Replace("\", IO.Path.DirectorySeparatorChar), "UPDT")
             RaiseEvent ExitApplication()
 
         Catch ex As Exception

@@ -21,7 +21,8 @@ Public Class Setup
     Private SourceDir As String = My.Computer.FileSystem.GetParentPath(Application.ExecutablePath) & "\ProgData\"
 
     ''' <summary>
-    ''' An empty Home gives the home folder that the Mini-Menu builds.
+    ''' An empty Home gives the home folder that the Mini-Menu builds. Its separators become the
+    ''' platform's, since Mono finds a started program's assemblies only through such a path.
     ''' </summary>
     Sub New(ByVal Name As String, ByVal Home As String)
         ProgName = Name
@@ -29,14 +30,14 @@ Public Class Setup
             Dim MD As String = My.Computer.FileSystem.SpecialDirectories.MyDocuments & "\"
             Home = My.Computer.FileSystem.GetParentPath(MD) & "\Application Data\" & "AlveRix\" & Name & "\"
         End If
-        HomeDir = Home
+        HomeDir = Home.Replace("\", IO.Path.DirectorySeparatorChar)
     End Sub
 
     ''' <summary>
-    ''' The folder with a trailing separator, e.g. HomeDir &amp; "ProgData\".
+    ''' The folder with a trailing separator, e.g. HomeDir &amp; "ProgData/".
     ''' </summary>
     Public Function GetLoc(ByVal Location As LocationOf) As String
-        Return HomeDir & Location.ToString & "\"
+        Return HomeDir & Location.ToString & IO.Path.DirectorySeparatorChar
     End Function
 
     ''' <summary>
@@ -46,7 +47,7 @@ Public Class Setup
         Get
             Dim Exe As String = GetLoc(LocationOf.ProgData) & ProgName & ".exe"
             If Not IO.File.Exists(Exe) Then Return ""
-            Return FileVersionInfo.GetVersionInfo(IO.Path.GetFullPath(Exe.Replace("\", IO.Path.DirectorySeparatorChar))).FileVersion
+            Return FileVersionInfo.GetVersionInfo(Exe).FileVersion
         End Get
     End Property
 

@@ -275,7 +275,7 @@ Public Class MM_Win
             Dim FormSize As New Size(ListView1.Size.Width, FormHeight)
             ListViewWin.Size = FormSize
         Catch ex As Exception
-            MsgBox(ex)
+            MsgBox(ex.Message)
             ErrLog(ex)
         End Try
     End Sub
@@ -722,7 +722,8 @@ Public Class MM_Win
     Private Sub FolderBookmarksToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FolderBookmarksToolStripMenuItem.Click
         Try
             If IO.File.Exists(ProgData & "Folder Bookmarks.exe") Then
-                Process.Start(ProgData & "Folder Bookmarks.exe")
+                ' Mono finds a started program's assemblies only through the platform's separators.
+                Process.Start((ProgData & "Folder Bookmarks.exe").Replace("\", IO.Path.DirectorySeparatorChar))
             Else
                 MsgBox("Can't Find Folder Bookmarks")
             End If
