@@ -304,7 +304,7 @@ Public Class BM_Manager
 
                     ' Stepping back one makes Next revisit this position, which now holds the row
                     ' that followed the removed one.
-                    If pointer <> 0 Then pointer -= 1    'Take one away from pointer for the next run around
+                    pointer -= 1    'Take one away from pointer for the next run around
                     Continue For
                 Else
                     'Add to dupe checking array
@@ -322,7 +322,7 @@ Public Class BM_Manager
 
                         ' Only the first, oldest occurrence of an ID survives; later duplicates
                         ' are removed.
-                        If pointer <> 0 Then pointer -= 1    'Take one away from pointer for the next run around
+                        pointer -= 1    'Take one away from pointer for the next run around
                     Else
                         'Keep
                         Continue For
@@ -332,7 +332,7 @@ Public Class BM_Manager
                 'Null value
                 Recent_Table.Rows.RemoveAt(pointer)
 
-                If pointer <> 0 Then pointer -= 1    'Take one away from pointer for the next run around
+                pointer -= 1    'Take one away from pointer for the next run around
             End If
         Next
     End Sub

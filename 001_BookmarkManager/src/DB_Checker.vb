@@ -391,6 +391,8 @@ Public Class DB_Checker
             If CurRow.Item("Name").ToString.ToUpper = FirstRow.Item("Name").ToString.ToUpper Then   'Check if Name is same
                 If CurRow.Item("Target").ToString.ToUpper = FirstRow.Item("Target").ToString.ToUpper Then   'Same Link so can remove duplicate
                     RemoveItem(CurRowIndx)
+                    ' The next row slid into this position, so the search goes on from here.
+                    CurRowIndx -= 1
                     Continue While
                 End If
             End If
