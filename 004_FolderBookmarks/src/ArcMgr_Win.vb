@@ -57,8 +57,9 @@ Public Class ArcMgr_Win
     Public Sub Merge()
         Dim InDB_Mgr As New BM_Manager(FB_Win.Data & "Temp\", FB_Win.HomeDir & "ProgData\", FB_Win.RecentLeng, True)
 
-        ' Both lists are refilled on every merge so that name and target checks see the current
-        ' database.
+        ' The lists and the category map are refilled on every merge so that name and target
+        ' checks see the current database, and a second merge maps its own categories.
+        CatLookup.Clear()
         BMs.Clear()
         For Each Item As BM_Item In FB_Win.BM_Mgr.LoadCatItms(-1)
             BMs.Add(Item)
@@ -84,7 +85,6 @@ Public Class ArcMgr_Win
             Dim InDB_Katindex = InDB_Cat.Index
             If DB_Katindex = -1 Then ' SUB: Category with same name doesn't exist
                 FB_Win.BM_Mgr.AddCat(InDB_Cat)
-                ' Dictionary.Add throws on a repeated archive index, which fails the whole merge.
                 CatLookup.Add(InDB_Katindex, InDB_Cat.Index)
             Else ' SUB: If a category with same name exists
                 CatLookup.Add(InDB_Katindex, DB_Katindex)
@@ -133,21 +133,21 @@ Public Class ArcMgr_Win
     End Sub
 
     Private Function CheckForDouble(ByVal Item As BM_Item) As DoubleCheck
-        ' Incoming entries whose target file is not found on disk by File.Exists are dropped
-        ' before any name or target comparison.
-        If Not IO.File.Exists(Item.TargetLoc) Then Return DoubleCheck.Discard
+        ' Incoming entries whose target file or folder is not found on disk are dropped before
+        ' any name or target comparison.
+        If Not (IO.File.Exists(Item.TargetLoc) Or IO.Directory.Exists(Item.TargetLoc)) Then Return DoubleCheck.Discard
 
         Dim UpperName As String = Item.Name.ToUpper
         Dim UpperTargetLoc As String = Item.TargetLoc.ToUpper
 
-        ' Each existing bookmark is checked for target first, then name, and the loop returns on
-        ' the first hit. So a name match on an earlier entry returns Rename even if a later entry
-        ' shares the target. Both comparisons ignore case.
+        ' A target shared with any existing bookmark discards the entry, even when an earlier one
+        ' shares its name; a shared name alone renames it. Both comparisons ignore case.
+        Dim Result As DoubleCheck = DoubleCheck.Passed
         For Each BM As BM_Item In BMs
             If BM.TargetLoc.ToUpper = UpperTargetLoc Then Return DoubleCheck.Discard
-            If BM.Name.ToUpper = UpperName Then Return DoubleCheck.Rename
+            If BM.Name.ToUpper = UpperName Then Result = DoubleCheck.Rename
         Next
-        Return DoubleCheck.Passed
+        Return Result
     End Function
 
     Private Function CheckForDouble(ByVal Name As String) As DoubleCheck
