@@ -16,9 +16,9 @@ Public Class Setup
     Private WithEvents Uninstall_BW As New BackgroundWorker
     Private ProgName, HomeDir As String
     ''' <summary>
-    ''' The ProgData folder unpacked beside the setup, the same place FBSetup_Win unpacks it.
+    ''' The ProgData folder unpacked beside the setup, where FBSetup_Win unpacks it.
     ''' </summary>
-    Private SourceDir As String = My.Computer.FileSystem.GetParentPath(Application.ExecutablePath) & "\ProgData\"
+    Private SourceDir As String = IO.Path.GetDirectoryName(GetType(Setup).Assembly.Location) & "\ProgData\"
 
     ''' <summary>
     ''' An empty Home gives the home folder that the Mini-Menu builds. Its separators become the
