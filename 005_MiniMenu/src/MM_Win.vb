@@ -335,6 +335,8 @@ Public Class MM_Win
                         End If
                     Else
                         MsgBox("That name is in use." & vbNewLine & "Please choose a different name.")
+                        ' The lists already show the refused name, so they are rebuilt from disk.
+                        LoadBookmarks(Cat)
                     End If
                 End If
             End If
