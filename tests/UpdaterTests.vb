@@ -1,0 +1,52 @@
+Imports Xunit
+
+''' <summary>
+''' The updater's check against a version file served on 127.0.0.1, and Folder Bookmarks' Check
+''' for Updates when no server answers.
+''' </summary>
+Public Class UpdaterTests
+    Private ReadOnly Work As String = NewDir("update")
+
+    Private Function UpdatingWindowOpen() As Boolean
+        Return Application.OpenForms.Cast(Of Form).Any(Function(Win) Win.Text = "Updating...")
+    End Function
+
+    ''' <summary>
+    ''' Checks against a version file offering Offered, answering each message box with Answer.
+    ''' </summary>
+    Private Function Check(ByVal Offered As String, ByVal Answer As String) As String
+        Using Listener As New Net.HttpListener
+            Listener.Prefixes.Add("http://127.0.0.1:8766/")
+            Listener.Start()
+            Listener.BeginGetContext(Sub(Result)
+                                         Dim Context As Net.HttpListenerContext = Listener.EndGetContext(Result)
+                                         Dim Body() As Byte = Text.Encoding.ASCII.GetBytes(Offered & vbCrLf & "http://127.0.0.1:8766/Setup.exe" & vbCrLf)
+                                         Context.Response.OutputStream.Write(Body, 0, Body.Length)
+                                         Context.Response.Close()
+                                     End Sub, Nothing)
+            Using Boxes As New MsgBoxes(Answer)
+                Assert.True(New Updater.Updater().Start(Work, "Folder Bookmarks", "http://127.0.0.1:8766/Ver.txt", "2.1.0.1"))
+                WaitFor(Function() Not UpdatingWindowOpen())
+                Return Boxes.Shown.Single
+            End Using
+        End Using
+    End Function
+
+    <Fact>
+    Sub OnlyANewerVersionIsOffered()
+        Assert.Equal("Folder Bookmarks 2.1.0.2 is available." & vbCrLf & "Would you like to download it?", Check("2.1.0.2", "No"))
+        Assert.Equal("You already have the latest version of Folder Bookmarks", Check("2.1.0.1", "OK"))
+        Assert.Equal("You already have the latest version of Folder Bookmarks", Check("2.0.9.9", "OK"))
+    End Sub
+
+    <Fact>
+    Sub StoppedServerIsLoggedAndTheProgressWindowCloses()
+        Dim FB As Folder_Bookmarks.FB_Win = StartFB()
+        Folder_Bookmarks.My.MySettings.Default.UpdateURL = "http://127.0.0.1:8767/Ver.txt"
+        FB.Update_MI.PerformClick()
+        Assert.True(UpdatingWindowOpen())
+        WaitFor(Function() Not UpdatingWindowOpen())
+        Assert.Contains("WebException", IO.File.ReadAllText(DataDir & "Error_log.txt"))
+        Assert.True(FB.Visible)
+    End Sub
+End Class
