@@ -56,6 +56,9 @@ Public Class ArcMgr_Win
 
     Public Sub Merge()
         Dim InDB_Mgr As New BM_Manager(FB_Win.Data & "Temp\", FB_Win.HomeDir & "ProgData\", FB_Win.RecentLeng, True)
+        ' On a worker, FB_Win is that thread's own instance, which a pooled thread keeps from an
+        ' earlier merge: its manager first reads the database as it is now.
+        FB_Win.BM_Mgr.LoadDataSet()
 
         ' The lists and the category map are refilled on every merge so that name and target
         ' checks see the current database, and a second merge maps its own categories.
