@@ -42,7 +42,7 @@ Public Class UpdaterTests
     <Fact>
     Sub StoppedServerIsLoggedAndTheProgressWindowCloses()
         Dim FB As Folder_Bookmarks.FB_Win = StartFB()
-        Folder_Bookmarks.My.MySettings.Default.UpdateURL = "http://127.0.0.1:8767/Ver.txt"
+        Folder_Bookmarks.My.MySettings.Default("UpdateURL") = "http://127.0.0.1:8767/Ver.txt"
         FB.Update_MI.PerformClick()
         Assert.True(UpdatingWindowOpen())
         WaitFor(Function() Not UpdatingWindowOpen())

@@ -62,15 +62,12 @@ Namespace My
         End Property
 
         'The version file read by Options > Check for Updates; stubs/update_server.sh serves it here
-        <Global.System.Configuration.UserScopedSettingAttribute(), _
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(), _
          Global.System.Configuration.DefaultSettingValueAttribute("http://127.0.0.1:8765/Ver.txt")> _
-        Public Property UpdateURL() As String
+        Public ReadOnly Property UpdateURL() As String
             Get
                 Return CType(Me("UpdateURL"), String)
             End Get
-            Set(ByVal value As String)
-                Me("UpdateURL") = value
-            End Set
         End Property
     End Class
 End Namespace
