@@ -104,4 +104,26 @@ Public Class MiniMenuTests
         Assert.Equal({"B.txt", "C.txt"}, Listing(Cat))
         Assert.Equal("/bin/sh", IO.File.ReadAllText(Cat & "C.txt"))
     End Sub
+
+    ''' <summary>
+    ''' Edits the label of the item shown as Shown in the list window's list, raising its
+    ''' label-edit events as the editor does.
+    ''' </summary>
+    Private Sub RenameInListWindow(ByVal Shown As String, ByVal Label As String)
+        Dim Index As Integer = Array.IndexOf(Names(MyProject.Forms.ListViewWin.ListView1), Shown)
+        Dim Raise = Function(Name As String) GetType(ListView).GetMethod(Name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Raise("OnBeforeLabelEdit").Invoke(MyProject.Forms.ListViewWin.ListView1, {New LabelEditEventArgs(Index)})
+        Raise("OnAfterLabelEdit").Invoke(MyProject.Forms.ListViewWin.ListView1, {New LabelEditEventArgs(Index, Label)})
+    End Sub
+
+    <Fact>
+    Sub SuccessiveRenamesInTheListWindowRenameTheEditedBookmark()
+        Start("A1", "/bin/sh", "A2", "/bin/ls", "A3", "/bin/cat")
+        RenameInListWindow("A1", "Zulu")
+        ' Mono's label editor keeps the Enter that confirms the edit.
+        RenameInListWindow("A2", "Bravo" & vbCrLf)
+        Assert.Equal({"A3.txt", "Bravo.txt", "Zulu.txt"}, Listing(Cat))
+        Assert.Equal("/bin/ls", IO.File.ReadAllText(Cat & "Bravo.txt"))
+        Assert.Equal({"A3", "Bravo", "Zulu"}, Names(MyProject.Forms.ListViewWin.ListView1))
+    End Sub
 End Class

@@ -1,18 +1,17 @@
 Imports Xunit
 
 ''' <summary>
-''' The updater's check against a version file served on 127.0.0.1, and Folder Bookmarks' Check
-''' for Updates when no server answers.
+''' Folder Bookmarks' Check for Updates against a version file served on 127.0.0.1, and when no
+''' server answers.
 ''' </summary>
 Public Class UpdaterTests
-    Private ReadOnly Work As String = NewDir("update")
-
     Private Function UpdatingWindowOpen() As Boolean
         Return Application.OpenForms.Cast(Of Form).Any(Function(Win) Win.Text = "Updating...")
     End Function
 
     ''' <summary>
-    ''' Checks against a version file offering Offered, answering each message box with Answer.
+    ''' Checks for updates from Folder Bookmarks' Options menu against a version file offering
+    ''' Offered, answering each message box with Answer.
     ''' </summary>
     Private Function Check(ByVal Offered As String, ByVal Answer As String) As String
         Using Listener As New Net.HttpListener
@@ -24,8 +23,10 @@ Public Class UpdaterTests
                                          Context.Response.OutputStream.Write(Body, 0, Body.Length)
                                          Context.Response.Close()
                                      End Sub, Nothing)
+            Dim FB As Folder_Bookmarks.FB_Win = StartFB()
+            Folder_Bookmarks.My.MySettings.Default("UpdateURL") = "http://127.0.0.1:8766/Ver.txt"
             Using Boxes As New MsgBoxes(Answer)
-                Assert.True(New Updater.Updater().Start(Work, "Folder Bookmarks", "http://127.0.0.1:8766/Ver.txt", "2.1.0.1"))
+                FB.Update_MI.PerformClick()
                 WaitFor(Function() Not UpdatingWindowOpen())
                 Return Boxes.Shown.Single
             End Using
@@ -47,6 +48,7 @@ Public Class UpdaterTests
         Assert.True(UpdatingWindowOpen())
         WaitFor(Function() Not UpdatingWindowOpen())
         Assert.Contains("WebException", IO.File.ReadAllText(DataDir & "Error_log.txt"))
+        Assert.StartsWith("<Folder Bookmarks - 2.1.0.1>", IO.File.ReadAllText(DataDir & "Error_log.txt"))
         Assert.True(FB.Visible)
     End Sub
 End Class

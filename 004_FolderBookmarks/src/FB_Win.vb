@@ -170,7 +170,7 @@ Public Class FB_Win
     End Sub
 
     Private Sub Update_MI_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Update_MI.Click
-        Updt.Start(HomeDir, "Folder Bookmarks", My.Settings.UpdateURL, ProductVersion)
+        Updt.Start(HomeDir, "Folder Bookmarks", My.Settings.UpdateURL, My.Application.Info.Version.ToString)
     End Sub
 
     Private Sub Updt_ExitApplication() Handles Updt.ExitApplication
@@ -213,7 +213,7 @@ Public Class FB_Win
     Public Sub ErrLog(ByVal ErrData As Error_Reporting.ErrorData)
         Try
             Dim LogWriter As New IO.StreamWriter(ErrorLog, True)
-            LogWriter.WriteLine("<Folder Bookmarks - " & ProductVersion & "><" & Now.ToShortDateString() & ", " & Now.ToLongTimeString() & ">")
+            LogWriter.WriteLine("<Folder Bookmarks - " & My.Application.Info.Version.ToString & "><" & Now.ToShortDateString() & ", " & Now.ToLongTimeString() & ">")
             LogWriter.WriteLine("")
             LogWriter.WriteLine(ErrData.Ex.ToString())
             If ErrData.OtherInfo <> "" Then LogWriter.WriteLine(ErrData.OtherInfo)

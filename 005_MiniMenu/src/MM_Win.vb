@@ -329,6 +329,7 @@ Public Class MM_Win
                         If IO.File.Exists(Categories & Cat & "\" & EditName & ".txt") Then 'Rename old fv file
                             My.Computer.FileSystem.RenameFile(Categories & Cat & "\" & EditName & ".txt", NewName & ".txt")
                             ListView1.Sort()
+                            ListViewWin.ListView1.Sort()
                         Else                                  'If the file was moved or deleted
                             ' The old bookmark file is gone, so both lists are rebuilt from disk.
                             LoadBookmarks(Cat)
@@ -566,8 +567,8 @@ Public Class MM_Win
     End Function
 
     ''' <summary>
-    ''' These characters are not allowed in Windows file names, and the bookmark name becomes a .txt
-    ''' file name.
+    ''' These characters and line breaks are not allowed in Windows file names, and the bookmark
+    ''' name becomes a .txt file name.
     ''' </summary>
     Sub NameFilter(ByRef InName As String)
         InName = InName.Replace("|", "")
@@ -578,6 +579,8 @@ Public Class MM_Win
         InName = InName.Replace("\", "")
         InName = InName.Replace("/", "")
         InName = InName.Replace(":", "")
+        InName = InName.Replace(vbCr, "")
+        InName = InName.Replace(vbLf, "")
     End Sub
 
     Private Sub CopyToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CopyToolStripMenuItem.Click
