@@ -74,6 +74,32 @@ Public Class ArchiveTests
         Assert.Equal({"Docs=" & Work & "A", "Other=" & Work & "B", "Other (2)=" & Work & "C"}, AllBMs(FB))
     End Sub
 
+    ''' <summary>
+    ''' Restores Arc in a restore window and returns the message it shows.
+    ''' </summary>
+    Private Function FailedRestore(ByVal Win As Form, ByVal Path As TextBox, ByVal Restore As Button, ByVal Arc As String) As String
+        Win.Show()
+        Path.Text = Arc
+        Using Boxes As New MsgBoxes()
+            Restore.PerformClick()
+            WaitFor(Function() Boxes.Shown.Count > 0)
+            Win.Close()
+            Return Boxes.Shown.Single
+        End Using
+    End Function
+
+    <Fact>
+    Sub FailedRestoresAreReported()
+        Dim FB As Folder_Bookmarks.FB_Win = StartFB()
+        ' A category without a name, and an old archive's bookmark file without its .txt name
+        IO.File.WriteAllText(Work & "Bad.FBArc", "<Bookmarks><Cat_Data><ID>0</ID><Order>0</Order></Cat_Data></Bookmarks>")
+        IO.File.WriteAllText(Work & "Bad.fba", ">>DIR>>Work" & vbLf & ">>BM>>ab" & vbLf & "/bin/sh" & vbLf)
+        Dim Mgr As Folder_Bookmarks.ArcMgr_Win = MyProject.Forms.ArcMgr_Win
+        Assert.StartsWith("Restore bookmarks failed: ", FailedRestore(Mgr, Mgr.RestoreLoc_TB, Mgr.Restore_Btn, Work & "Bad.FBArc"))
+        Dim Prev As Folder_Bookmarks.ArcPrev_Win = MyProject.Forms.ArcPrev_Win
+        Assert.StartsWith("Restore bookmarks failed: ", FailedRestore(Prev, Prev.ArcLoc_TB, Prev.Restore_Btn, Work & "Bad.fba"))
+    End Sub
+
     <Fact>
     Sub TwoRestoresInARowBothMerge()
         Dim FB As Folder_Bookmarks.FB_Win = StartFB()

@@ -91,6 +91,39 @@ Public Class FolderBookmarksTests
     End Sub
 
     <Fact>
+    Sub ATypedCategoryNameThatExistsTakesTheBookmark()
+        Dim FB As Folder_Bookmarks.FB_Win = StartFB()
+        FB.BM_Mgr.AddCat(New Category With {.Name = "Tools"})
+        Dim Add As Folder_Bookmarks.Add_Win = MyProject.Forms.Add_Win
+        Add.Show()
+        ' Typed into the box's text field, which picks no item of the list
+        Dim Typed As TextBox = GetType(ComboBox).GetField("textbox_ctrl", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Add.ComboBox1)
+        Typed.Text = "tools"
+        Assert.Equal(-1, Add.ComboBox1.SelectedIndex)
+        Drop(Add, "Target_TB_DragDrop", "/bin/sh")
+        Using Boxes As New MsgBoxes()
+            Add.Add_Btn.PerformClick()
+            Assert.Empty(Boxes.Shown)
+        End Using
+        WaitLoaded(FB.BM_Mgr)
+        Assert.Equal("Tools", FB.GetCat())
+        Assert.Equal({"sh"}, Names(FB.BM_LV))
+    End Sub
+
+    <Fact>
+    Sub OnlyFilesCanBeDropped()
+        StartFB()
+        For Each Handler In {"Add_Win.Target_TB_DragEnter", "Add_Win.Example_Panel_DragEnter", "Add_Win.ImageFile_TB_DragEnter", "ArcMgr_Win.RestoreLoc_TB_DragEnter", "ArcPrev_Win.ArcLoc_TB_DragEnter"}
+            Dim Win As Form = CallByName(MyProject.Forms, Handler.Split("."c)(0), CallType.Get)
+            For Each Dropped In {New DataObject(DataFormats.Text, "/bin/sh"), New DataObject(DataFormats.FileDrop, {"/bin/sh"})}
+                Dim Args As New DragEventArgs(Dropped, 0, 0, 0, DragDropEffects.All, DragDropEffects.None)
+                Win.GetType.GetMethod(Handler.Split("."c)(1), BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Win, {Win, Args})
+                Assert.Equal(Dropped.GetDataPresent(DataFormats.FileDrop), Args.Effect <> DragDropEffects.None)
+            Next
+        Next
+    End Sub
+
+    <Fact>
     Sub CategoryManagerAddsRenamesMovesAndDeletes()
         Dim FB As Folder_Bookmarks.FB_Win = StartFB()
         Dim Mgr As Folder_Bookmarks.CatMgr_Win = MyProject.Forms.CatMgr_Win

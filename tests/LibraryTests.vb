@@ -82,6 +82,20 @@ Public Class LibraryTests
     End Sub
 
     <Fact>
+    Sub CheckerKeepsIconsOfAFolderWithoutSeparatorAndAFileItCannotRead()
+        AddBM(Mgr(), "Iconed", "/bin/ls", Filled(Color.Red))
+        Dim DS As DataSet = New DB_Checker().CheckDB(Dir & "Bookmarks.XML", Dir.TrimEnd("/"c))
+        Assert.Equal(0, DS.Tables("BM_Data").Rows(0)("Cust_Icon"))
+        Assert.True(IO.File.Exists(Dir & "0.png"))
+
+        Dim Cut As String = IO.File.ReadAllText(Dir & "Bookmarks.XML")
+        Cut = Cut.Remove(Cut.IndexOf("</BM_Data>"))
+        IO.File.WriteAllText(Dir & "Bookmarks.XML", Cut)
+        Mgr()
+        Assert.Equal(Cut, IO.File.ReadAllText(Dir & "Bookmarks.XML"))
+    End Sub
+
+    <Fact>
     Sub BookmarksAreAddedEditedAndDeletedWithTheirIcons()
         Dim M As BM_Manager = Mgr()
         Dim Plain As BM_Item = AddBM(M, "Plain", "/bin/sh")
@@ -161,6 +175,21 @@ Public Class LibraryTests
     End Sub
 
     <Fact>
+    Sub UsingABookmarkDuringALoadReloadsRecentWithoutWaitingOut()
+        ' On a window's thread, whose messages bring the load's completion back
+        Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext)
+        Dim M As BM_Manager = Mgr()
+        Dim BM As BM_Item = AddBM(M, "A", "/bin/sh")
+        Dim Loaded As New List(Of Integer)
+        AddHandler M.Loaded_BMs, Sub(Items, List, Cat) Loaded.Add(Cat)
+        M.LoadBMs(-1, True)
+        Dim Took As Stopwatch = Stopwatch.StartNew
+        M.UpdateRecent(BM.Index)
+        Assert.InRange(Took.Elapsed.TotalSeconds, 0, 5)
+        WaitFor(Function() Loaded.Contains(-2), 5)
+    End Sub
+
+    <Fact>
     Sub LoadBMsRaisesTheItemsWithTheirIcons()
         Dim M As BM_Manager = Mgr()
         AddBM(M, "Missing", "/no/such/file")
@@ -181,7 +210,7 @@ Public Class LibraryTests
     End Sub
 
     <Fact>
-    Sub GetIconCentresTheImageIn32By32()
+    Sub GetIconCentresTheImageInASquareOfTheGivenSize()
         Dim Wide As New Bitmap(64, 32)
         Graphics.FromImage(Wide).Clear(Color.Red)
         Dim Icon As Bitmap = Icon_Manager.GetIcon(Wide, 32)
@@ -189,5 +218,9 @@ Public Class LibraryTests
         Assert.Equal(0, Icon.GetPixel(16, 4).A)
         Assert.Equal(Color.Red.ToArgb, Icon.GetPixel(16, 16).ToArgb)
         Assert.Equal(0, Icon.GetPixel(16, 28).A)
+        Icon = Icon_Manager.GetIcon(Wide, 64)
+        Assert.Equal(New Size(64, 64), Icon.Size)
+        Assert.Equal(0, Icon.GetPixel(32, 8).A)
+        Assert.Equal(Color.Red.ToArgb, Icon.GetPixel(32, 32).ToArgb)
     End Sub
 End Class

@@ -57,6 +57,16 @@ Public Class MiniMenuTests
     End Sub
 
     <Fact>
+    Sub ABookmarkThatCannotBeShownIsReportedAndLogged()
+        ' No ProgData/Delete.ico for the missing target's icon
+        Using Boxes As New MsgBoxes()
+            Start("Gone", "/no/such/file")
+            Assert.NotEmpty(Boxes.Shown)
+        End Using
+        Assert.Contains("Exception", IO.File.ReadAllText(DataDir & "Error_log.txt"))
+    End Sub
+
+    <Fact>
     Sub DroppedBookmarksTakeTheFirstFreeName()
         Dim MM As Mini_Menu.MM_Win = Start("Report", "/bin/sh")
         Assert.Equal({"Work"}, MM.TabControl1.TabPages.Cast(Of TabPage).Select(Function(Tab) Tab.Text))

@@ -72,6 +72,7 @@ Public Class OlderScreensTests
         Win.Clear_CB.Checked = Clear
         Win.Del_CB.Checked = Replace
         Win.RArc_Btn.PerformClick()
+        Win.RArc_Btn.PerformClick()
         WaitFor(Function() Win.IsDisposed)
         Return Bookmarks()
     End Function
@@ -82,6 +83,14 @@ Public Class OlderScreensTests
         Assert.Equal({"Misc/List.txt=/bin/ls", "Work/Keep.txt=/bin/true", "Work/Shell.txt=/bin/old"}, Restore(Arc, False, False))
         Assert.Equal({"Misc/List.txt=/bin/ls", "Work/Keep.txt=/bin/true", "Work/Shell.txt=/bin/sh"}, Restore(Arc, False, True))
         Assert.Equal({"Misc/List.txt=/bin/ls", "Work/Shell.txt=/bin/sh"}, Restore(Arc, True, False))
+    End Sub
+
+    <Fact>
+    Sub ExtractedBookmarkFilesKeepTheirLines()
+        Dim Text As String = "/bin/sh" & Environment.NewLine & "second line"
+        Dim Arc As Folder_Bookmarks.Arc_Win = MyProject.Forms.Arc_Win
+        Assert.True(Arc.Decompress(Compress("Work/Notes=" & Text)))
+        Assert.Equal(Text, IO.File.ReadAllText(DataDir & "Arc/Work/Notes.txt"))
     End Sub
 
     <Fact>

@@ -36,6 +36,7 @@ Public Class UpdaterTests
     <Fact>
     Sub OnlyANewerVersionIsOffered()
         Assert.Equal("Folder Bookmarks 2.1.0.2 is available." & vbCrLf & "Would you like to download it?", Check("2.1.0.2", "No"))
+        Assert.Equal("Folder Bookmarks 10.0.0.0 is available." & vbCrLf & "Would you like to download it?", Check("10.0.0.0", "No"))
         Assert.Equal("You already have the latest version of Folder Bookmarks", Check("2.1.0.1", "OK"))
         Assert.Equal("You already have the latest version of Folder Bookmarks", Check("2.0.9.9", "OK"))
     End Sub

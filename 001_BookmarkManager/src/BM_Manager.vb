@@ -258,7 +258,8 @@ Public Class BM_Manager
         If ReloadAfter = True Then
             ' Waits for a running load to finish, checking up to 51 times 200 ms apart (about 10
             ' seconds) on the calling thread; if the worker is still busy after that, the reload
-            ' is silently skipped.
+            ' is silently skipped. The calling thread's messages are handled meanwhile, since the
+            ' worker's completion, which ends IsBusy, comes back through them.
             For count = 0 To 50
                 If Not LoadBM_BW.IsBusy Then
                     LoadBMs(-2, UseIcons)
@@ -269,6 +270,7 @@ Public Class BM_Manager
                     'Exit
                     Exit For
                 End If
+                Application.DoEvents()
                 Threading.Thread.Sleep(200)
             Next
         End If
@@ -1056,8 +1058,9 @@ SaveChanges:
                 ' until disposed.
                 IconBmp = CType(Ico.Clone, Image)
                 Ico.Dispose()
+                BlankBmp.Dispose()
 
-                Return CType(IconBmp.Clone, Image)
+                Return IconBmp
             Else
                 'Custom icon data file did not exist
                 Return BlankBmp

@@ -5,7 +5,8 @@ Imports System.Data
 
 ''' <summary>
 ''' Repairs a bookmark DataSet read from XML and writes it back. Load and save failures are reported
-''' through OnError and not thrown, so callers must handle that event.
+''' through OnError and not thrown, so callers must handle that event. A file that could not be
+''' read is not written over.
 ''' </summary>
 Public Class DB_Checker
     Dim DS As DataSet
@@ -14,6 +15,7 @@ Public Class DB_Checker
     Dim Recent_Table As DataTable
     Public Event OnError(ByVal ErrData As Error_Reporting.ErrorData, ByVal Message As String)
     Dim WorkingDir As String
+    Dim LoadFailed As Boolean
 
     'Entry point
     Public Function CheckDB(ByVal DBLoc As String, Optional ByVal DataDir As String = "") As DataSet
@@ -22,20 +24,20 @@ Public Class DB_Checker
         ' final bookmark IDs.
         If IO.File.Exists(DBLoc) Then
             ' The folder needs a trailing backslash because icon paths are built by plain
-            ' concatenation, e.g. WorkingDir & "5" & ".png".
+            ' concatenation, e.g. WorkingDir & "5" & ".png"; a given folder gets one if it lacks it.
             If DataDir <> "" AndAlso IO.Directory.Exists(DataDir) Then
-                WorkingDir = DataDir
+                WorkingDir = DataDir.TrimEnd("\"c, "/"c) & "\"
             Else
                 WorkingDir = My.Computer.FileSystem.GetParentPath(DBLoc) & "\"
             End If
-            ' If loading fails, the checks still run on whatever DS holds, and SaveDB then writes
-            ' that back to DBLoc.
+            ' If loading fails, the checks still run on whatever DS holds, but DBLoc is left as it
+            ' is, so a file that could not be read keeps the bookmarks it holds.
             LoadDB(DBLoc)
             CheckTables()
             CheckCats()
             CheckItems()
             CheckRecent()
-            SaveDB(DBLoc)
+            If Not LoadFailed Then SaveDB(DBLoc)
             Return DS
         Else
             'Create Database
@@ -90,7 +92,9 @@ Public Class DB_Checker
             DS = New DataSet("Bookmarks")
             ' A fresh DataSet is created so a previously loaded one is never merged into.
             DS.ReadXml(Loc)
+            LoadFailed = False
         Catch ex As Exception
+            LoadFailed = True
             Dim ErrDat As New Error_Reporting.ErrorData With {.Ex = ex, .OtherInfo = "LoadDB() load failed"}
             RaiseEvent OnError(ErrDat, "Load bookmark database failed")
         End Try
@@ -404,13 +408,13 @@ Public Class DB_Checker
         BM_Table.Rows(RowIndex).Item("ID") = ID
     End Sub
     ''' <summary>
-    ''' Removes the row and the first Recent entry with the same ID.
+    ''' Removes the row, and the first Recent entry with the same ID when no other row keeps that ID.
     ''' </summary>
     Private Sub RemoveItem(ByVal RowIndex As Integer)
         Dim ID As Integer = CInt(BM_Table.Rows(RowIndex).Item("ID"))
         BM_Table.Rows.RemoveAt(RowIndex)
         Dim RecentIndex As Integer = FindRecentIndex(ID)
-        If RecentIndex <> -1 Then Recent_Table.Rows.RemoveAt(RecentIndex)
+        If RecentIndex <> -1 AndAlso GetRowIndex(ID) = -1 Then Recent_Table.Rows.RemoveAt(RecentIndex)
     End Sub
     ''' <summary>
     ''' Returns the first row at or after StartingRowIndx with this ID, skipping null IDs. Returns

@@ -16,8 +16,8 @@ Public Class Icon_Manager
         Return CurList
     End Function
     ''' <summary>
-    ''' Scales so the longer side equals Size, keeps the aspect ratio, and centres the shorter side.
-    ''' Example: 64x32 at Size 32 gives a factor of 2, 32x16, drawn at (0, 8).
+    ''' Scales so the longer side equals Size, keeps the aspect ratio, and centres the shorter side
+    ''' on a Size x Size canvas. Example: 64x32 at Size 32 gives a factor of 2, 32x16, drawn at (0, 8).
     ''' </summary>
     Shared Function GetIcon(ByVal Image As Image, ByVal Size As Integer) As Image
         'Get scale difference ratio of biggest side
@@ -27,11 +27,13 @@ Public Class Icon_Manager
         Else
             ScalingFactor = CSng(Image.Height / Size)
         End If
-        Dim ScaledImage As New Bitmap(Image, CInt(Image.Width / ScalingFactor), CInt(Image.Height / ScalingFactor))
+        Dim ScaledImage As New Bitmap(CInt(Image.Width / ScalingFactor), CInt(Image.Height / ScalingFactor))
         Dim ScaleGraph As Graphics = Graphics.FromImage(ScaledImage)
         ScaleGraph.InterpolationMode = InterpolationMode.High
+        ScaleGraph.DrawImage(Image, 0, 0, ScaledImage.Width, ScaledImage.Height)
+        ScaleGraph.Dispose()
         'Center the image in a standard canvas
-        Dim CentredImage As New Bitmap(32, 32)
+        Dim CentredImage As New Bitmap(Size, Size)
         Dim CenterGraph As Graphics = Graphics.FromImage(CentredImage)
         Dim DrawPoint As New Point
         If Image.Width > Image.Height Then
@@ -42,6 +44,8 @@ Public Class Icon_Manager
             DrawPoint.Y = 0
         End If
         CenterGraph.DrawImage(ScaledImage, DrawPoint)
+        CenterGraph.Dispose()
+        ScaledImage.Dispose()
         Return CentredImage
     End Function
 End Class

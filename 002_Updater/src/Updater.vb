@@ -58,8 +58,11 @@ Public Class Updater
             Status_Lb.Text = Text
         End Sub
 
+        ''' <summary>
+        ''' May be called from a worker; the window is closed on the thread that made it.
+        ''' </summary>
         Public Sub Close()
-            Frm.Close()
+            If Frm.InvokeRequired Then Frm.Invoke(New MethodInvoker(AddressOf Frm.Close)) Else Frm.Close()
         End Sub
 
     End Class
@@ -115,7 +118,8 @@ Public Class Updater
             DataURL = Fs.ReadLine()
             Fs.Close()
 
-            If New_Version > Curr_Ver Then
+            ' Compared part by part as numbers, so 1.10 is newer than 1.9.
+            If New Version(New_Version) > New Version(Curr_Ver) Then
                 e.Result = True
             End If
 
@@ -147,6 +151,7 @@ Public Class Updater
             Else
                 ' The check failed and OnError has reported it.
                 UI.Close()
+                RaiseEvent Finish()
             End If
 
         Catch ex As Exception

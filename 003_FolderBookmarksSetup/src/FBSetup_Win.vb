@@ -28,9 +28,10 @@ Public Class FBSetup_Win
     End Sub
 
     Public Sub Start_Install()
-        ' Running copies are closed first, so their files are not in use while they are replaced.
-        StopProcesses()
         Try
+            ' Running copies are closed first, so their files are not in use while they are
+            ' replaced; a copy that can't be closed fails the install.
+            StopProcesses()
             'delete temp data
             If IO.Directory.Exists(DataDir) Then
                 My.Computer.FileSystem.DeleteDirectory(DataDir, FileIO.DeleteDirectoryOption.DeleteAllContents)
@@ -43,6 +44,7 @@ Public Class FBSetup_Win
             Dim TStream As IO.Stream = ExecutingAssembly.GetManifestResourceStream("Folder_Bookmarks_Setup.FB_DATA.comp")
             Dim ByteDatabase(TStream.Length - 1) As Byte
             TStream.Read(ByteDatabase, 0, TStream.Length)
+            TStream.Close()
             ' Unpack appends names directly, so the target path needs a trailing backslash.
             New_Compiler.Unpack(ByteDatabase, My.Computer.FileSystem.GetParentPath(DataDir) & "\")
 
@@ -65,9 +67,11 @@ Public Class FBSetup_Win
     Public Sub StopProcesses()
         Dim AllProcesses() As Process = Process.GetProcesses
         For Each Proc As Process In AllProcesses
-            ' ProcessName has no ".exe" extension. Every process with this name is killed.
+            ' ProcessName has no ".exe" extension. Every process with this name is killed, and
+            ' waited for, since Kill only starts its end.
             If Proc.ProcessName = "Folder Bookmarks" Then
                 Proc.Kill()
+                Proc.WaitForExit()
             End If
         Next
     End Sub

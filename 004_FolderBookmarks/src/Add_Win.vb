@@ -57,7 +57,8 @@ Public Class Add_Win
     End Sub
 
     Private Sub Target_TB_DragEnter(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles Target_TB.DragEnter
-        e.Effect = DragDropEffects.Copy
+        ' Only files and folders can be dropped.
+        If e.Data.GetDataPresent(DataFormats.FileDrop) Then e.Effect = DragDropEffects.Copy
     End Sub
 
     Private Sub Target_TB_DragDrop(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles Target_TB.DragDrop
@@ -145,8 +146,9 @@ Public Class Add_Win
 
     Sub AddtoCat(ByVal BMIndex As Integer)
 
-        ' An index of -1 means the text was typed rather than picked from the list; empty text
-        ' means no category.
+        ' Typed text that names a category in the list picks it. An index of -1 then means a
+        ' new name was typed; empty text means no category.
+        If ComboBox1.SelectedIndex = -1 Then ComboBox1.SelectedIndex = ComboBox1.FindStringExact(ComboBox1.Text)
         If ComboBox1.SelectedIndex = -1 Then
             'Add a new category if not selected...
             If ComboBox1.Text = "" Then
@@ -223,7 +225,7 @@ Public Class Add_Win
     End Sub
 
     Private Sub Example_Panel_DragEnter(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles Example_Panel.DragEnter
-        e.Effect = DragDropEffects.Copy
+        If e.Data.GetDataPresent(DataFormats.FileDrop) Then e.Effect = DragDropEffects.Copy
     End Sub
 
     Private Sub Example_Panel_DragDrop(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles Example_Panel.DragDrop
@@ -231,7 +233,7 @@ Public Class Add_Win
     End Sub
 
     Private Sub ImageFile_TB_DragEnter(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles ImageFile_TB.DragEnter
-        e.Effect = DragDropEffects.Copy
+        If e.Data.GetDataPresent(DataFormats.FileDrop) Then e.Effect = DragDropEffects.Copy
     End Sub
 
     Private Sub ImageFile_TB_DragDrop(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles ImageFile_TB.DragDrop
@@ -304,8 +306,11 @@ Public Class Add_Win
                     'Gets image from file's icon
                     img = Drawing.Icon.ExtractAssociatedIcon(ImageFile_TB.Text).ToBitmap
                 End If
-                'Resizes image to fit area
+                'Resizes image to fit area; the source and the previous preview are let go, so the
+                'file is not held open
+                If Not IsNothing(Example_Panel.BackgroundImage) Then Example_Panel.BackgroundImage.Dispose()
                 Example_Panel.BackgroundImage = Bookmark_Manager.Icon_Manager.GetIcon(img, 32)
+                img.Dispose()
                 ' Leaving here skips the reset below, which is reached only when the file is
                 ' missing or loading failed.
                 UseImage = True

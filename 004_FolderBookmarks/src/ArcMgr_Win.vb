@@ -3,6 +3,8 @@ Public Class ArcMgr_Win
     Private BMs As New List(Of BM_Item)
     Private Cats As New List(Of Category)
     Private CatLookup As New Dictionary(Of Integer, Integer)
+    'A failed merge's error, for RunWorkerCompleted: a cancelled worker discards its Result
+    Private MergeError As Error_Reporting.ErrorData
 
     Private Enum DoubleCheck
         Discard = 0
@@ -26,7 +28,7 @@ Public Class ArcMgr_Win
             e.Cancel = True
             Dim Data As New Error_Reporting.ErrorData
             Data.Ex = ex
-            e.Result = Data
+            MergeError = Data
             Exit Sub
         End Try
     End Sub
@@ -42,7 +44,7 @@ Public Class ArcMgr_Win
 
             Me.Close()
         Else ' SUB: Process exited with error
-            Dim ErrData As Error_Reporting.ErrorData = e.Result
+            Dim ErrData As Error_Reporting.ErrorData = MergeError
             FB_Win.ErrLog(ErrData) 'SUB: Log error
             FB_Win.ErrMsg("Restore bookmarks failed: " & ErrData.Ex.Message)
         End If
@@ -61,7 +63,8 @@ Public Class ArcMgr_Win
         FB_Win.BM_Mgr.LoadDataSet()
 
         ' The lists and the category map are refilled on every merge so that name and target
-        ' checks see the current database, and a second merge maps its own categories.
+        ' checks see the current database, and a second merge maps its own categories. Each
+        ' bookmark added is put in the list too, so the archive's own repeats are caught.
         CatLookup.Clear()
         BMs.Clear()
         For Each Item As BM_Item In FB_Win.BM_Mgr.LoadCatItms(-1)
@@ -100,6 +103,7 @@ Public Class ArcMgr_Win
             Select Case CheckForDouble(Item)
                 Case DoubleCheck.Passed
                     FB_Win.BM_Mgr.AddBM(Item, False)
+                    BMs.Add(Item)
                     ' A bookmark whose archive category has no mapping is still added, just
                     ' without a category.
                     If CatLookup.ContainsKey(Item.CatIndex) Then
@@ -122,6 +126,7 @@ Public Class ArcMgr_Win
                 If CheckForDouble(Item.Name & " (" & n & ")") = DoubleCheck.Passed Then ' SUB: This name has double check passed
                     Item.Name = Item.Name & " (" & n & ")"
                     FB_Win.BM_Mgr.AddBM(Item, True)
+                    BMs.Add(Item)
 
                     If CatLookup.ContainsKey(Item.CatIndex) Then
                         FB_Win.BM_Mgr.AddtoCat(Item.Index, CatLookup(Item.CatIndex), True)
@@ -216,7 +221,8 @@ Public Class ArcMgr_Win
     End Sub
 
     Private Sub RestoreLoc_TB_DragEnter(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles RestoreLoc_TB.DragEnter
-        e.Effect = DragDropEffects.Link
+        ' Only files can be dropped.
+        If e.Data.GetDataPresent(DataFormats.FileDrop) Then e.Effect = DragDropEffects.Link
     End Sub
 
     Private Sub RestoreLoc_TB_DragDrop(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles RestoreLoc_TB.DragDrop

@@ -1,6 +1,8 @@
 Imports Bookmark_Manager
 
 Public Class ArcPrev_Win
+    'A failed restore's error, for RunWorkerCompleted: a cancelled worker discards its Result
+    Private RestoreError As Error_Reporting.ErrorData
 
 #Region "Load n Select"
     Private Sub ArcPrev_Win_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
@@ -38,12 +40,12 @@ Public Class ArcPrev_Win
             Convert(arc, BMs, ArcUD)
             ArcMgr_Win.Merge()
         Catch ex As Exception
-            ' Failure is signalled through Cancel, and the error travels in Result to
+            ' Failure is signalled through Cancel, and the error travels in RestoreError to
             ' RunWorkerCompleted.
             e.Cancel = True
             Dim ED As New Error_Reporting.ErrorData
             ED.Ex = ex
-            e.Result = ED
+            RestoreError = ED
         End Try
     End Sub
 
@@ -56,7 +58,7 @@ Public Class ArcPrev_Win
             FB_Win.NotifyMsg("Finished restoring bookmarks!", 5000)
             Me.Close()
         Else
-            Dim msg As Error_Reporting.ErrorData = e.Result
+            Dim msg As Error_Reporting.ErrorData = RestoreError
             FB_Win.ErrLog(msg)
             FB_Win.ErrMsg("Restore bookmarks failed: " + msg.Ex.Message)
         End If
@@ -105,7 +107,8 @@ Public Class ArcPrev_Win
 
 #Region "Drag n Drop"
     Private Sub ArcLoc_TB_DragEnter(sender As System.Object, e As System.Windows.Forms.DragEventArgs) Handles ArcLoc_TB.DragEnter
-        e.Effect = DragDropEffects.Link
+        ' Only files can be dropped.
+        If e.Data.GetDataPresent(DataFormats.FileDrop) Then e.Effect = DragDropEffects.Link
     End Sub
 
     Private Sub ArcLoc_TB_DragDrop(sender As System.Object, e As System.Windows.Forms.DragEventArgs) Handles ArcLoc_TB.DragDrop

@@ -10,8 +10,9 @@ Public Class Arc_Win
     Dim Loc As String
 
     Public Function Compress(ByVal OutFile As String) As Boolean
+        Dim sw As StreamWriter = Nothing
         Try
-            Dim sw As StreamWriter = New StreamWriter(OutFile, False)
+            sw = New StreamWriter(OutFile, False)
 
             Dim Category As String = ""
             Dim Bookmark As String = ""
@@ -30,6 +31,7 @@ Public Class Arc_Win
             sw.Close()
             Return True
         Catch ex As Exception
+            If sw IsNot Nothing Then sw.Close()
             FB_Win.ErrMsg("Archive create failed")
             FB_Win.ErrLog(ex)
             Return False
@@ -37,6 +39,8 @@ Public Class Arc_Win
     End Function
 
     Public Function Decompress(ByVal InFile As String) As Boolean
+        Dim sr As StreamReader = Nothing
+        Dim SW As StreamWriter = Nothing
         Try
             'Remove all files in Arc dir
             ClearArcDir()
@@ -45,11 +49,12 @@ Public Class Arc_Win
             If Not File.Exists(InFile) = True Then
                 Return False
             End If
-            Dim sr As StreamReader = New StreamReader(InFile)
+            sr = New StreamReader(InFile)
             Dim LineReader As String = ""
             Dim Category As String = ""
             Dim Bookmark As String = ""
-            Dim SW As StreamWriter = Nothing
+            'Set at each bookmark, so a line break goes only between its lines
+            Dim FirstLine As Boolean = True
             Do Until sr.EndOfStream = True
                 LineReader = sr.ReadLine()
                 ' Markers are found anywhere in the line. A content line holding marker text is
@@ -72,15 +77,19 @@ Public Class Arc_Win
                     End If
                     Dim NewBookmark As StreamWriter = New StreamWriter(ArcDir & Category & "\" & Bookmark)
                     SW = NewBookmark
+                    FirstLine = True
                 ElseIf LineReader.Contains(">>ENDBM>>") Then
                     SW.Close()
                 ElseIf LineReader.Contains(">>ENDDIR>>") Then
                     GoTo skip
                 Else
-                    ' Lines before the first category or bookmark marker are ignored.
+                    ' Lines before the first category or bookmark marker are ignored. Compress ends
+                    ' each file with a line break, so the file gets them back only between lines.
                     If Not Category = "" Then
                         If Not Bookmark = "" Then
+                            If Not FirstLine Then SW.WriteLine()
                             SW.Write(LineReader)
+                            FirstLine = False
                         End If
                     End If
                 End If
@@ -89,6 +98,8 @@ skip:
             sr.Close()
             Return True
         Catch ex As Exception
+            If SW IsNot Nothing Then SW.Close()
+            If sr IsNot Nothing Then sr.Close()
             FB_Win.ErrMsg("Archive open failed")
             FB_Win.ErrLog(ex)
             Complete = False
@@ -231,6 +242,8 @@ skip:
     End Sub
 
     Private Sub RArc_Btn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RArc_Btn.Click
+        ' A second restore is ignored while the worker is still running.
+        If Restore_BW.IsBusy Then Exit Sub
         Loc = RA_TB.Text
         ' Options are copied to fields because the worker thread must not read the form's
         ' controls.
@@ -306,6 +319,7 @@ skip:
                 End If
             Else
                 MsgBox("That File doesn't exist")
+                Complete = False
             End If
         Catch ex As Exception
             FB_Win.ErrMsg("Restore Archive Failed")

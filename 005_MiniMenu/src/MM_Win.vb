@@ -579,6 +579,7 @@ Public Class MM_Win
         InName = InName.Replace("\", "")
         InName = InName.Replace("/", "")
         InName = InName.Replace(":", "")
+        InName = InName.Replace("""", "")
         InName = InName.Replace(vbCr, "")
         InName = InName.Replace(vbLf, "")
     End Sub
@@ -699,9 +700,9 @@ Public Class MM_Win
             ' caller.
             BMSize = ReadText(BMSizeFile)
             Dim TestInt As Double = BMSize / 2
-            ' A size whose half prints with a decimal point is raised by one, so 17 becomes 18.
+            ' A size whose half is not whole is raised by one, so 17 becomes 18.
             ' The result is then clamped to 16 to 32, so 40 gives 32 and 10 gives 16.
-            If TestInt.ToString.Contains(".") Then BMSize += 1
+            If TestInt <> Math.Floor(TestInt) Then BMSize += 1
             If BMSize > 32 Then BMSize = 32
             If BMSize < 16 Then BMSize = 16             '//Minimum vis icon size is 16*16
         Else
