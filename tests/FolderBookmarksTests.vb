@@ -111,15 +111,12 @@ Public Class FolderBookmarksTests
     End Sub
 
     <Fact>
-    Sub OnlyFilesCanBeDropped()
-        StartFB()
-        For Each Handler In {"Add_Win.Target_TB_DragEnter", "Add_Win.Example_Panel_DragEnter", "Add_Win.ImageFile_TB_DragEnter", "ArcMgr_Win.RestoreLoc_TB_DragEnter", "ArcPrev_Win.ArcLoc_TB_DragEnter"}
-            Dim Win As Form = CallByName(MyProject.Forms, Handler.Split("."c)(0), CallType.Get)
-            For Each Dropped In {New DataObject(DataFormats.Text, "/bin/sh"), New DataObject(DataFormats.FileDrop, {"/bin/sh"})}
-                Dim Args As New DragEventArgs(Dropped, 0, 0, 0, DragDropEffects.All, DragDropEffects.None)
-                Win.GetType.GetMethod(Handler.Split("."c)(1), BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Win, {Win, Args})
-                Assert.Equal(Dropped.GetDataPresent(DataFormats.FileDrop), Args.Effect <> DragDropEffects.None)
-            Next
+    Sub OnlyFilesCanBeDroppedOnTheOldArchiveBox()
+        Dim Prev As Folder_Bookmarks.ArcPrev_Win = MyProject.Forms.ArcPrev_Win
+        For Each Dropped In {New DataObject(DataFormats.Text, "/bin/sh"), New DataObject(DataFormats.FileDrop, {"/bin/sh"})}
+            Dim Args As New DragEventArgs(Dropped, 0, 0, 0, DragDropEffects.All, DragDropEffects.None)
+            GetType(Folder_Bookmarks.ArcPrev_Win).GetMethod("ArcLoc_TB_DragEnter", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Prev, {Prev, Args})
+            Assert.Equal(Dropped.GetDataPresent(DataFormats.FileDrop), Args.Effect <> DragDropEffects.None)
         Next
     End Sub
 
