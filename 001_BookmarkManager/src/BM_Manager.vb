@@ -226,30 +226,33 @@ Public Class BM_Manager
 #Region "Recent"
     'Add to recently used list
     Public Sub UpdateRecent(ByVal BM_Index As Integer, Optional ByVal ReloadAfter As Boolean = True)
-        'Get the current index from the RecentLastUse dictionary
-        Dim RecInd As Integer = FindRecentIndex(BM_Index)
-        ' Recent_Table is kept oldest first, so a bookmark used again is removed and re-added at
-        ' the end to become the newest entry.
-        If RecInd = -1 Then
-            'New addition
-            Dim NewItm As DataRow = Recent_Table.NewRow
+        ' The edit waits for a running load to finish reading the tables.
+        SyncLock TableLock
+            'Get the current index from the RecentLastUse dictionary
+            Dim RecInd As Integer = FindRecentIndex(BM_Index)
+            ' Recent_Table is kept oldest first, so a bookmark used again is removed and re-added at
+            ' the end to become the newest entry.
+            If RecInd = -1 Then
+                'New addition
+                Dim NewItm As DataRow = Recent_Table.NewRow
 
-            'Set the Index
-            NewItm.Item("ID") = BM_Index
+                'Set the Index
+                NewItm.Item("ID") = BM_Index
 
-            'Add the new item
-            Recent_Table.Rows.Add(NewItm)
-        Else
-            'Remove the old item
-            Recent_Table.Rows.RemoveAt(RecInd)
+                'Add the new item
+                Recent_Table.Rows.Add(NewItm)
+            Else
+                'Remove the old item
+                Recent_Table.Rows.RemoveAt(RecInd)
 
-            'Add the new item
-            Dim NewItm As DataRow = Recent_Table.NewRow
-            NewItm.Item("ID") = BM_Index
-            Recent_Table.Rows.Add(NewItm)
-        End If
+                'Add the new item
+                Dim NewItm As DataRow = Recent_Table.NewRow
+                NewItm.Item("ID") = BM_Index
+                Recent_Table.Rows.Add(NewItm)
+            End If
 
-        RemovetoFit()
+            RemovetoFit()
+        End SyncLock
 
         'Save the db
         SaveDB()
@@ -623,6 +626,8 @@ Public Class BM_Manager
     '////Bookmarks
     'Load Bms
     Private WithEvents LoadBM_BW As New System.ComponentModel.BackgroundWorker
+    'Held while the worker reads the tables and while they are edited from another thread
+    Private ReadOnly TableLock As New Object
     ''' <summary>
     ''' CatIndex echoes the requested view so a handler can tell which list the result belongs to.
     ''' </summary>
@@ -661,7 +666,11 @@ Public Class BM_Manager
             ImageList.ImageSize = itemSize
             ImageList.ColorDepth = ColorDepth.Depth32Bit
 
-            Dim Items() As BM_Item = LoadCatItms(CatIndx)
+            ' Read under TableLock, which the edits of the recent list and deletes take.
+            Dim Items() As BM_Item
+            SyncLock TableLock
+                Items = LoadCatItms(CatIndx)
+            End SyncLock
 
             'File association dictionary for custminimising icons loaded
             Dim FileAssocDict As New Dictionary(Of String, Integer)
@@ -966,10 +975,12 @@ notoverlay:
 
     'Delete items in range
     Public Sub DelBMRange(ByVal Indexes() As Integer)
-        For Each Indx As Integer In Indexes
-            ' Each delete skips its own save so the file is written once for the whole range.
-            DelBM(Indx, False)
-        Next
+        SyncLock TableLock
+            For Each Indx As Integer In Indexes
+                ' Each delete skips its own save so the file is written once for the whole range.
+                DelBM(Indx, False)
+            Next
+        End SyncLock
 
         SaveDB()
     End Sub

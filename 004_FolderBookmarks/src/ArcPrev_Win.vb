@@ -76,32 +76,36 @@ Public Class ArcPrev_Win
         ' Bookmarks that come before the first >>DIR>> line are linked to this category, which is
         ' not passed to AddCat.
         Dim CurrentCat As New Bookmark_Manager.Category
-        While Not r.EndOfStream
-            line = r.ReadLine
-            If line.Contains(">>DIR>>") Then
-                ' The marker must open the line: Remove(0, 7) drops exactly the seven characters
-                ' of ">>DIR>>", and the rest becomes the category name.
-                Dir = line.Remove(0, 7)
-                Dim Cat As New Bookmark_Manager.Category
-                Cat.Name = Dir
-                BM_Mgr.AddCat(Cat)
-                CurrentCat = Cat
-            ElseIf line.Contains(">>BM>>") Then
-                ' ">>BM>>" is six characters long.
-                BM = line.Remove(0, 6)
-                Dim Site As New BM_Item
-                Site.Name = Common_Ops.GetFileName(BM, ".txt")
-                ' The line after a bookmark marker holds its target, so it is read here and never
-                ' tested as a marker.
-                Site.TargetLoc = r.ReadLine
-                BM_Mgr.AddBM(Site, False)
-                BM_Mgr.AddtoCat(Site.Index, CurrentCat.Index, False)
-            End If
-        End While
-        ' Saved once, after the whole file has been read.
-        BM_Mgr.SaveDB()
-        r.Close()
-        r.Dispose()
+        ' Closed in Finally, so a failed line or save doesn't leave the archive open.
+        Try
+            While Not r.EndOfStream
+                line = r.ReadLine
+                If line.Contains(">>DIR>>") Then
+                    ' The marker must open the line: Remove(0, 7) drops exactly the seven characters
+                    ' of ">>DIR>>", and the rest becomes the category name.
+                    Dir = line.Remove(0, 7)
+                    Dim Cat As New Bookmark_Manager.Category
+                    Cat.Name = Dir
+                    BM_Mgr.AddCat(Cat)
+                    CurrentCat = Cat
+                ElseIf line.Contains(">>BM>>") Then
+                    ' ">>BM>>" is six characters long.
+                    BM = line.Remove(0, 6)
+                    Dim Site As New BM_Item
+                    Site.Name = Common_Ops.GetFileName(BM, ".txt")
+                    ' The line after a bookmark marker holds its target, so it is read here and never
+                    ' tested as a marker.
+                    Site.TargetLoc = r.ReadLine
+                    BM_Mgr.AddBM(Site, False)
+                    BM_Mgr.AddtoCat(Site.Index, CurrentCat.Index, False)
+                End If
+            End While
+            ' Saved once, after the whole file has been read.
+            BM_Mgr.SaveDB()
+        Finally
+            r.Close()
+            r.Dispose()
+        End Try
     End Sub
 #End Region
 
