@@ -8,7 +8,8 @@ Imports Bookmark_Manager
 Public Class FB_Win
     'The folders shared with the Mini-Menu and the installer, built as MM_Win builds them
     Public MD As String = My.Computer.FileSystem.SpecialDirectories.MyDocuments & "\"
-    Public HomeDir As String = My.Computer.FileSystem.GetParentPath(MD) & "\Application Data\" & "AlveRix\" & "Folder Bookmarks\"
+    'A documents folder at the top, such as root's /root under Mono, has "/" as its parent
+    Public HomeDir As String = My.Computer.FileSystem.GetParentPath(MD).TrimEnd("/"c) & "\Application Data\" & "AlveRix\" & "Folder Bookmarks\"
     Public Data As String = HomeDir & "Data\"
     Public Categories As String = Data & "Categories\"
     'Work folder of the older version's archive window (Arc_Win)

@@ -8,7 +8,8 @@ Public Class MM_Win
     'Declaring all variables
     'Create the file directories to read and write to
     Dim MD As String = My.Computer.FileSystem.SpecialDirectories.MyDocuments & "\"
-    Dim ApplicationData As String = My.Computer.FileSystem.GetParentPath(MD) & "\Application Data\"
+    'A documents folder at the top, such as root's /root under Mono, has "/" as its parent
+    Dim ApplicationData As String = My.Computer.FileSystem.GetParentPath(MD).TrimEnd("/"c) & "\Application Data\"
     Dim HomeDir As String = ApplicationData & "AlveRix\" & "Folder Bookmarks\"
     Dim ProgData As String = HomeDir & "ProgData\"
     Dim Data As String = HomeDir & "Data\"
