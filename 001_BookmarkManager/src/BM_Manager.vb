@@ -228,7 +228,7 @@ Public Class BM_Manager
     Public Sub UpdateRecent(ByVal BM_Index As Integer, Optional ByVal ReloadAfter As Boolean = True)
         ' The edit waits for a running load to finish reading the tables.
         SyncLock TableLock
-            'Get the current index from the RecentLastUse dictionary
+            'Get the current index in the recent list
             Dim RecInd As Integer = FindRecentIndex(BM_Index)
             ' Recent_Table is kept oldest first, so a bookmark used again is removed and re-added at
             ' the end to become the newest entry.
@@ -547,7 +547,6 @@ Public Class BM_Manager
 
         'Removent remove empty items
         Dim NewCatList As New List(Of Category)
-        Dim Custom As String = ""
         For Each itm In Cats
             If Not IsNothing(itm) Then
                 NewCatList.Add(itm)
@@ -565,10 +564,7 @@ Public Class BM_Manager
         Next
 
         'Return the list
-        LoadCats = NewCatList.ToArray
-
-        'Return the values
-        Return LoadCats
+        Return NewCatList.ToArray
     End Function
 
     'Move cat up/down
@@ -660,10 +656,7 @@ Public Class BM_Manager
 
             'First load the class structure of BMs
             Dim ImageList As New ImageList()
-            Dim itemSize As New Size()
-            itemSize.Height = 32
-            itemSize.Width = 32
-            ImageList.ImageSize = itemSize
+            ImageList.ImageSize = New Size(32, 32)
             ImageList.ColorDepth = ColorDepth.Depth32Bit
 
             ' Read under TableLock, which the edits of the recent list and deletes take.
@@ -677,9 +670,6 @@ Public Class BM_Manager
             ' Image list slots 0 and 1 hold the delete and folder images added below, so per-item
             ' icons start at 2; missing targets use 0 and folders use 1.
             Dim Pointer As Integer = 2
-
-            'Count of processed items
-            Dim ImageCount As Integer = 0
 
             'Add custom sys icons to image list
             ImageList.Images.Add(DelImg)
@@ -760,9 +750,6 @@ notoverlay:
                         End If
                     End If
                 End If
-
-                itm = Nothing
-                ImageCount += 1
             Next
 
             'Add the image list to the object array

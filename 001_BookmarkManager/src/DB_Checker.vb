@@ -350,7 +350,6 @@ Public Class DB_Checker
         'Get all files in appdata
         'Check all names and verify format if invalid flag ext/delete
         Dim FileArray() As String = My.Computer.FileSystem.GetFiles(WorkingDir, FileIO.SearchOption.SearchTopLevelOnly, "*.png").ToArray
-        Dim Remaining As New List(Of Integer)
         ' Every listed index already has its own existing file, so equal counts mean no other .png
         ' is present.
         If FileArray.Length = Indexes.Count Then    'If the same count then all exist
