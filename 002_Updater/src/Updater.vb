@@ -17,32 +17,20 @@ Public Class Updater
 
         Public Sub New()
 
-            Dim FrmSize As New Size(), LocTemp As New Point()
-
             Frm.FormBorderStyle = FormBorderStyle.FixedToolWindow
-            FrmSize.Width = 436
-            FrmSize.Height = 86
-            Frm.Size = FrmSize
+            Frm.Size = New Size(436, 86)
             Frm.Text = "Updating..."
             Frm.ShowIcon = False
 
             Status_Lb.AutoSize = False
-            FrmSize.Width = 406
-            FrmSize.Height = 13
-            Status_Lb.Size = FrmSize
-            LocTemp.X = 12
-            LocTemp.Y = 9
+            Status_Lb.Size = New Size(406, 13)
             Status_Lb.TextAlign = ContentAlignment.TopCenter
-            Status_Lb.Location = LocTemp
+            Status_Lb.Location = New Point(12, 9)
             Status_Lb.Text = "Checking for Updates..."
 
             Dim Pb_Dwnl As New ProgressBar()
-            FrmSize.Width = 406
-            FrmSize.Height = 23
-            Pb_Dwnl.Size = FrmSize
-            LocTemp.X = 12
-            LocTemp.Y = 25
-            Pb_Dwnl.Location = LocTemp
+            Pb_Dwnl.Size = New Size(406, 23)
+            Pb_Dwnl.Location = New Point(12, 25)
             Pb_Dwnl.Style = ProgressBarStyle.Marquee
 
 
