@@ -203,19 +203,19 @@ Public Class Add_Win
     End Sub
 
     Private Sub ChooseFile_Btn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ChooseFile_Btn.Click
-        Dim x As String = ""
+        Dim Filter As String = ""
         If UseImageFile_RB.Checked Then
-            x = "Image Files|"
+            Filter = "Image Files|"
             'add image extensions
-            For Each y As String In Bookmark_Manager.Icon_Manager.GetImageExtList
+            For Each Ext As String In Bookmark_Manager.Icon_Manager.GetImageExtList
                 ' Each entry gets a "*" in front, so entries carry their leading dot, e.g. ".png"
                 ' gives "*.png;".
-                x &= "*" & y & ";"
+                Filter &= "*" & Ext & ";"
             Next
         Else
-            x = "All Files|*.*"
+            Filter = "All Files|*.*"
         End If
-        OpenImageDialog.Filter = x
+        OpenImageDialog.Filter = Filter
         If Not OpenImageDialog.ShowDialog = Windows.Forms.DialogResult.Cancel Then
             ImageFile_TB.Text = OpenImageDialog.FileName
         End If
@@ -241,20 +241,20 @@ Public Class Add_Win
     End Sub
 
     Private Sub ProcessDrop(ByVal e As DragEventArgs)
-        Dim x As String = CType(e.Data.GetData(DataFormats.FileDrop), Array).GetValue(0).ToString()
+        Dim DropLoc As String = CType(e.Data.GetData(DataFormats.FileDrop), Array).GetValue(0).ToString()
 
         ' Folders and missing paths are refused; only existing files can supply an image or icon.
-        If Not IO.File.Exists(x) Then
+        If Not IO.File.Exists(DropLoc) Then
             MsgBox("Only use files.", MsgBoxStyle.Information)
         Else
             If UseImageFile_RB.Checked Then
                 'Only use images
-                Dim i As List(Of String) = Bookmark_Manager.Icon_Manager.GetImageExtList
+                Dim ImageExts As List(Of String) = Bookmark_Manager.Icon_Manager.GetImageExtList
                 ' Lowercased so it matches the entries of the image extension list.
-                Dim ext As String = GetExt(GetName(x)).ToLower
-                If i.Contains(ext) Then
+                Dim ext As String = GetExt(GetName(DropLoc)).ToLower
+                If ImageExts.Contains(ext) Then
                     'Is an image file
-                    ImageFile_TB.Text = x
+                    ImageFile_TB.Text = DropLoc
                 Else
                     MsgBox("Only use image files." & vbCrLf & _
                                         "To use the associated icon of a file, please select '" & _
@@ -263,7 +263,7 @@ Public Class Add_Win
                 End If
             Else
                 ' Use any extension
-                ImageFile_TB.Text = x
+                ImageFile_TB.Text = DropLoc
             End If
             RefreshImage()
         End If
@@ -278,13 +278,13 @@ Public Class Add_Win
             Exit Sub
         End If
         If IO.File.Exists(Target_TB.Text) Then
-            Dim x As String = GetExt(Target_TB.Text)
+            Dim Ext As String = GetExt(Target_TB.Text)
             ' Lowercased so it matches the entries of the image extension list.
-            x = x.ToLower
-            Dim i As List(Of String) = Bookmark_Manager.Icon_Manager.GetImageExtList
+            Ext = Ext.ToLower
+            Dim ImageExts As List(Of String) = Bookmark_Manager.Icon_Manager.GetImageExtList
             ' An image picked as the target also becomes its own icon, which switches the custom
             ' icon section on.
-            If i.Contains(x) Then
+            If ImageExts.Contains(Ext) Then
                 'If an image file is selected, use it for the icon
                 UseCustIcon_CB.Checked = True
                 UseImageFile_RB.Checked = True

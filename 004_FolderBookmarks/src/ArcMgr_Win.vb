@@ -84,16 +84,16 @@ Public Class ArcMgr_Win
         For Each InDB_Cat As Category In InDB_Mgr.LoadCats(False)
             ' Categories are matched by name, ignoring case, only against the snapshot taken in
             ' Merge.
-            Dim DB_Katindex As Integer = CheckForCat(InDB_Cat.Name)
+            Dim DB_CatIndex As Integer = CheckForCat(InDB_Cat.Name)
             ' The archive's index is read before AddCat. The value stored after AddCat is read
             ' again from the category, so the map goes from archive index to the index held
             ' locally.
-            Dim InDB_Katindex = InDB_Cat.Index
-            If DB_Katindex = -1 Then ' SUB: Category with same name doesn't exist
+            Dim InDB_CatIndex = InDB_Cat.Index
+            If DB_CatIndex = -1 Then ' SUB: Category with same name doesn't exist
                 FB_Win.BM_Mgr.AddCat(InDB_Cat)
-                CatLookup.Add(InDB_Katindex, InDB_Cat.Index)
+                CatLookup.Add(InDB_CatIndex, InDB_Cat.Index)
             Else ' SUB: If a category with same name exists
-                CatLookup.Add(InDB_Katindex, DB_Katindex)
+                CatLookup.Add(InDB_CatIndex, DB_CatIndex)
             End If
         Next
     End Sub

@@ -31,13 +31,13 @@ Public Class ArcPrev_Win
     Private Sub Restore_BW_DoWork(sender As System.Object, e As System.ComponentModel.DoWorkEventArgs) Handles Restore_BW.DoWork
         Try
             Dim arc As String = e.Argument
-            Dim BMs As String = FB_Win.Data & "Temp\Bookmarks.XML"
-            If IO.File.Exists(BMs) Then
-                My.Computer.FileSystem.DeleteFile(BMs)
+            Dim TempDB As String = FB_Win.Data & "Temp\Bookmarks.XML"
+            If IO.File.Exists(TempDB) Then
+                My.Computer.FileSystem.DeleteFile(TempDB)
             End If
             My.Computer.FileSystem.CreateDirectory(FB_Win.Data & "Temp\")
-            Dim ArcUD As New BM_Manager(FB_Win.Data & "Temp\", FB_Win.HomeDir & "ProgData\", FB_Win.RecentLeng, False)
-            Convert(arc, BMs, ArcUD)
+            Dim ArcDB_Mgr As New BM_Manager(FB_Win.Data & "Temp\", FB_Win.HomeDir & "ProgData\", FB_Win.RecentLeng, False)
+            Convert(arc, TempDB, ArcDB_Mgr)
             ArcMgr_Win.Merge()
         Catch ex As Exception
             ' Failure is signalled through Cancel, and the error travels in RestoreError to
@@ -58,9 +58,9 @@ Public Class ArcPrev_Win
             FB_Win.NotifyMsg("Finished restoring bookmarks!", 5000)
             Me.Close()
         Else
-            Dim msg As Error_Reporting.ErrorData = RestoreError
-            FB_Win.ErrLog(msg)
-            FB_Win.ErrMsg("Restore bookmarks failed: " + msg.Ex.Message)
+            Dim ErrData As Error_Reporting.ErrorData = RestoreError
+            FB_Win.ErrLog(ErrData)
+            FB_Win.ErrMsg("Restore bookmarks failed: " + ErrData.Ex.Message)
         End If
     End Sub
 
@@ -91,13 +91,13 @@ Public Class ArcPrev_Win
                 ElseIf line.Contains(">>BM>>") Then
                     ' ">>BM>>" is six characters long.
                     BM = line.Remove(0, 6)
-                    Dim Site As New BM_Item
-                    Site.Name = Common_Ops.GetFileName(BM, ".txt")
+                    Dim NewBM As New BM_Item
+                    NewBM.Name = Common_Ops.GetFileName(BM, ".txt")
                     ' The line after a bookmark marker holds its target, so it is read here and never
                     ' tested as a marker.
-                    Site.TargetLoc = r.ReadLine
-                    BM_Mgr.AddBM(Site, False)
-                    BM_Mgr.AddtoCat(Site.Index, CurrentCat.Index, False)
+                    NewBM.TargetLoc = r.ReadLine
+                    BM_Mgr.AddBM(NewBM, False)
+                    BM_Mgr.AddtoCat(NewBM.Index, CurrentCat.Index, False)
                 End If
             End While
             ' Saved once, after the whole file has been read.

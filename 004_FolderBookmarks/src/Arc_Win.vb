@@ -50,18 +50,18 @@ Public Class Arc_Win
                 Return False
             End If
             sr = New StreamReader(InFile)
-            Dim LineReader As String = ""
+            Dim Line As String = ""
             Dim Category As String = ""
             Dim Bookmark As String = ""
             'Set at each bookmark, so a line break goes only between its lines
             Dim FirstLine As Boolean = True
             Do Until sr.EndOfStream = True
-                LineReader = sr.ReadLine()
+                Line = sr.ReadLine()
                 ' Markers are found anywhere in the line. A content line holding marker text is
                 ' taken as that marker.
-                If LineReader.Contains(">>DIR>>") Then
+                If Line.Contains(">>DIR>>") Then
                     ' Drops the 7-character ">>DIR>>" prefix, e.g. ">>DIR>>Work" gives "Work".
-                    Category = LineReader.Remove(0, 7)
+                    Category = Line.Remove(0, 7)
                     ' ArcDir is joined by plain concatenation, so it must end with a separator.
                     ' With "C:\Arc" the category would land in "C:\ArcWork", which this check
                     ' rejects.
@@ -69,18 +69,17 @@ Public Class Arc_Win
                         Throw New InvalidDataException("Archive category lies outside the archive directory")
                     End If
                     My.Computer.FileSystem.CreateDirectory(ArcDir & Category)
-                ElseIf LineReader.Contains(">>BM>>") Then
+                ElseIf Line.Contains(">>BM>>") Then
                     ' Drops the 6-character ">>BM>>" prefix.
-                    Bookmark = LineReader.Remove(0, 6)
+                    Bookmark = Line.Remove(0, 6)
                     If Not InArcDir(ArcDir & Category & "\" & Bookmark) Then
                         Throw New InvalidDataException("Archive bookmark lies outside the archive directory")
                     End If
-                    Dim NewBookmark As StreamWriter = New StreamWriter(ArcDir & Category & "\" & Bookmark)
-                    SW = NewBookmark
+                    SW = New StreamWriter(ArcDir & Category & "\" & Bookmark)
                     FirstLine = True
-                ElseIf LineReader.Contains(">>ENDBM>>") Then
+                ElseIf Line.Contains(">>ENDBM>>") Then
                     SW.Close()
-                ElseIf LineReader.Contains(">>ENDDIR>>") Then
+                ElseIf Line.Contains(">>ENDDIR>>") Then
                     GoTo skip
                 Else
                     ' Lines before the first category or bookmark marker are ignored. Compress ends
@@ -88,7 +87,7 @@ Public Class Arc_Win
                     If Not Category = "" Then
                         If Not Bookmark = "" Then
                             If Not FirstLine Then SW.WriteLine()
-                            SW.Write(LineReader)
+                            SW.Write(Line)
                             FirstLine = False
                         End If
                     End If
@@ -138,8 +137,8 @@ skip:
         ' Only the first dropped item is considered.
         Dim FileDrop As String = CType(e.Data.GetData(DataFormats.FileDrop), Array).GetValue(0).ToString
         If File.Exists(FileDrop) Then
-            Dim File = My.Computer.FileSystem.GetName(FileDrop)
-            If File.Contains(".fba") Then
+            Dim Name As String = My.Computer.FileSystem.GetName(FileDrop)
+            If Name.Contains(".fba") Then
                 RA_TB.Text = FileDrop
             End If
         End If
