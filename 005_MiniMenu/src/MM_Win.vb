@@ -68,15 +68,15 @@ Public Class MM_Win
         Try
             ListViewWin.Show()
             ' 205 is half the strip's 410-pixel width, so the strip sits centred on the top edge.
-            Dim Ticket As New Point(My.Computer.Screen.Bounds.Width / 2 - 205, 0)  '//Change to center of screen
-            MyBase.Location = Ticket          '//Center form
+            Dim FormLoc As New Point(My.Computer.Screen.Bounds.Width / 2 - 205, 0)  '//Change to center of screen
+            MyBase.Location = FormLoc          '//Center form
             Me.Visible = False
 
             ' Same offset as ListView1 inside the borderless strip, so the list window lies over
             ' it.
-            Ticket.X += 12
-            Ticket.Y = 32
-            ListViewWin.Location = Ticket
+            FormLoc.X += 12
+            FormLoc.Y = 32
+            ListViewWin.Location = FormLoc
 
             ' Creates the whole folder chain if missing, so listing categories does not fail on
             ' the first run.
@@ -262,10 +262,9 @@ Public Class MM_Win
             ' Height grows by 75 for each row of five icons, rounded up: 12 items give 3 rows and
             ' a height of 225. Five or fewer items keep 106, which is ListView1's designed height.
             Dim FormHeight As Integer = 0
-            Dim ItemCount As Integer = N
-            If ItemCount > 5 Then
-                Dim RowSpill As Integer = ItemCount Mod 5
-                Dim Nearest5 As Integer = ItemCount - RowSpill
+            If N > 5 Then
+                Dim RowSpill As Integer = N Mod 5
+                Dim Nearest5 As Integer = N - RowSpill
                 Dim Rows As Integer = Nearest5 / 5
                 If RowSpill > 0 Then Rows += 1
                 FormHeight = Rows * 75
@@ -273,8 +272,7 @@ Public Class MM_Win
                 FormHeight = 106
             End If
 
-            Dim FormSize As New Size(ListView1.Size.Width, FormHeight)
-            ListViewWin.Size = FormSize
+            ListViewWin.Size = New Size(ListView1.Size.Width, FormHeight)
         Catch ex As Exception
             MsgBox(ex.Message)
             ErrLog(ex)
@@ -297,8 +295,7 @@ Public Class MM_Win
 
 
             ' Deletes the .txt file for each selected item; a file already gone is skipped.
-            For Each ListViewItem In LV.SelectedItems
-                Dim Item As ListViewItem = ListViewItem
+            For Each Item As ListViewItem In LV.SelectedItems
                 Dim BM As String = Item.Text
                 If IO.File.Exists(Categories & Cat & "\" & BM & ".txt") Then
                     My.Computer.FileSystem.DeleteFile(Categories & Cat & "\" & BM & ".txt")
@@ -368,34 +365,34 @@ Public Class MM_Win
             ' Drop coordinates are in screen terms. This shifts them by the strip's fixed centred
             ' position to get ListView1 client coordinates.
             Dim LVClientLoc As New Point(e.X - (My.Computer.Screen.Bounds.Width / 2 - 198), e.Y - 34) '//Find center of screen and use it to offest
-            Dim Rtn As ListViewItem = Nothing
+            Dim TargetItem As ListViewItem = Nothing
             For Each item As ListViewItem In Me.ListView1.Items
                 ' The hit test covers only the BMSize icon square at each item's position. A drop
                 ' on the label below the icon finds no item and adds a bookmark instead.
                 If item.Position.X < LVClientLoc.X And item.Position.X + BMSize > LVClientLoc.X And item.Position.Y < LVClientLoc.Y And item.Position.Y + BMSize > LVClientLoc.Y Then
-                    Rtn = item '//Find item that zIndex was dragged over
+                    TargetItem = item '//Find item that zIndex was dragged over
                     DragBM = item.Text
                     Exit For
                 End If
             Next
-            If Rtn Is Nothing Then
+            If TargetItem Is Nothing Then
                 DragAdd(e)
                 Exit Sub
             End If
 
             Dim Cat As String = DragCat
-            If IO.File.Exists(Categories & Cat & "\" & Rtn.Text & ".txt") Then
-                Dim Loc As String = ReadText(Categories & Cat & "\" & Rtn.Text & ".txt")
+            If IO.File.Exists(Categories & Cat & "\" & TargetItem.Text & ".txt") Then
+                Dim Loc As String = ReadText(Categories & Cat & "\" & TargetItem.Text & ".txt")
                 If IO.Directory.Exists(Loc) Then
                     '//Get loc, if dir then run copy
                     Dim Sn As String = ""
                     If e.Data.GetData(DataFormats.FileDrop).Length > 1 Then Sn = "s"
-                    CopyToolStripMenuItem.Text = "Copy item" & Sn & " to '" & Rtn.Text & "' folder"
-                    MoveToolStripMenuItem.Text = "Move item" & Sn & " to '" & Rtn.Text & "' folder"
+                    CopyToolStripMenuItem.Text = "Copy item" & Sn & " to '" & TargetItem.Text & "' folder"
+                    MoveToolStripMenuItem.Text = "Move item" & Sn & " to '" & TargetItem.Text & "' folder"
                     AddToolStripMenuItem.Text = "Add item" & Sn & " as bookmark" & Sn
                     ' For a folder bookmark, this offers copy, move or add. Whichever item is
                     ' chosen uses DragData, DragCat and DragBM.
-                    Drag_CMS.Show(ListView1, Rtn.Position.X + BMSize / 2, Rtn.Position.Y + BMSize / 2)
+                    Drag_CMS.Show(ListView1, TargetItem.Position.X + BMSize / 2, TargetItem.Position.Y + BMSize / 2)
                 Else
                     DragAdd(e)
                 End If
@@ -466,8 +463,8 @@ Public Class MM_Win
 
     Sub OpenBM(Optional ByVal ParentDir As Boolean = False)
         Try
-            Dim LV As ListView.SelectedListViewItemCollection = ListViewWin.ListView1.SelectedItems
-            If LV.Count = 0 Then Exit Sub  '//Makes sure something is selected
+            Dim SelItems As ListView.SelectedListViewItemCollection = ListViewWin.ListView1.SelectedItems
+            If SelItems.Count = 0 Then Exit Sub  '//Makes sure something is selected
             ' A run in progress owns BMItems, so a second request is dropped rather than queued.
             If Open_BW.IsBusy Then Exit Sub
             ParDir = ParentDir
@@ -477,7 +474,7 @@ Public Class MM_Win
             Array.Resize(BMItems, 4999)
             CatName = GetCat()
 
-            For Each BM As ListViewItem In LV
+            For Each BM As ListViewItem In SelItems
                 BMItems(N) = BM
                 N += 1
             Next
@@ -700,10 +697,10 @@ Public Class MM_Win
             ' The file text is converted to Integer here, so non-numeric contents throw to the
             ' caller.
             BMSize = ReadText(BMSizeFile)
-            Dim TestInt As Double = BMSize / 2
+            Dim HalfSize As Double = BMSize / 2
             ' A size whose half is not whole is raised by one, so 17 becomes 18.
             ' The result is then clamped to 16 to 32, so 40 gives 32 and 10 gives 16.
-            If TestInt <> Math.Floor(TestInt) Then BMSize += 1
+            If HalfSize <> Math.Floor(HalfSize) Then BMSize += 1
             If BMSize > 32 Then BMSize = 32
             If BMSize < 16 Then BMSize = 16             '//Minimum vis icon size is 16*16
         Else
@@ -715,13 +712,8 @@ Public Class MM_Win
     Sub SetImageSize()
         GetIcnSize()
         'Sets the Mini-Menu icon size
-        Dim NewSize As Size
-        With NewSize
-            .Height = BMSize
-            .Width = BMSize
-        End With
         ' Set before LoadCats so the icons added there use the new size.
-        ImageList1.ImageSize = NewSize
+        ImageList1.ImageSize = New Size(BMSize, BMSize)
 
         LoadCats()
     End Sub
@@ -746,16 +738,15 @@ Public Class MM_Win
     Private Sub LocationToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LocationToolStripMenuItem.Click
         If ListViewWin.ListView1.SelectedItems.Count = 0 Then Exit Sub
 
-        Dim Item As ListView.SelectedListViewItemCollection = ListViewWin.ListView1.SelectedItems
-        Dim ItemMenu As ListViewItem = Item(0)
+        Dim Item As ListViewItem = ListViewWin.ListView1.SelectedItems(0)
         ' Places the tooltip near the selected icon's centre, shifted up and left.
-        Dim ToolTipLocationX As Integer = ItemMenu.Position.X + (BMSize / 2 - 14)
-        Dim ToolTipLocationY As Integer = ItemMenu.Position.Y + (BMSize / 2 - 40)
+        Dim ToolTipLocationX As Integer = Item.Position.X + (BMSize / 2 - 14)
+        Dim ToolTipLocationY As Integer = Item.Position.Y + (BMSize / 2 - 40)
         Dim Cat As String = GetCat()                              'Calls function to get the selected category
 
         Dim FL As String = ""
-        If IO.File.Exists(Categories & Cat & "\" & ItemMenu.Text & ".txt") Then
-            FL = ReadText(Categories & Cat & "\" & ItemMenu.Text & ".txt")
+        If IO.File.Exists(Categories & Cat & "\" & Item.Text & ".txt") Then
+            FL = ReadText(Categories & Cat & "\" & Item.Text & ".txt")
         Else
             FL = "Bookmark Not Found"
         End If
