@@ -143,7 +143,7 @@ Public Class ArcMgr_Win
     Private Function CheckForDouble(ByVal Item As BM_Item) As DoubleCheck
         ' Incoming entries whose target file or folder is not found on disk are dropped before
         ' any name or target comparison.
-        If Not (IO.File.Exists(Item.TargetLoc) Or IO.Directory.Exists(Item.TargetLoc)) Then Return DoubleCheck.Discard
+        If Not FB_Win.ExistCheck(Item.TargetLoc) Then Return DoubleCheck.Discard
 
         Dim UpperName As String = Item.Name.ToUpper
         Dim UpperTargetLoc As String = Item.TargetLoc.ToUpper
